@@ -9,10 +9,10 @@ Public Class NumberInput
 #Region "속성&메소드"
     Public Property TextNoComma() As String
         Get
-            ' The setter assigns the value as given, and TextChanged formats it.
             Return Me.Text.Replace(",", "")
         End Get
         Set(ByVal Value As String)
+            ' The value is assigned as given, and TextChanged formats it.
             Me.Text = Value
         End Set
     End Property
